@@ -1,6 +1,7 @@
 <System.Diagnostics.DebuggerNonUserCodeAttribute(), System.CodeDom.Compiler.GeneratedCodeAttribute("Microsoft.VisualStudio.Tools.Office.ProgrammingModel.dll", "10.0.0.0")> _
 Partial Friend NotInheritable Class Globals
 
+    Private Shared _ThisAddIn As ThisAddIn
     Private Shared _factory As Microsoft.Office.Tools.Outlook.Factory
 
     ''' <summary>

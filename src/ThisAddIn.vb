@@ -1,4 +1,4 @@
-Imports System.Xml
+﻿Imports System.Xml
 Imports System.Text.RegularExpressions
 Imports System.Text
 Imports Outlook = Microsoft.Office.Interop.Outlook
@@ -10,6 +10,42 @@ Imports System.Reflection
 Partial Public Class ThisAddIn
 
     Dim quote As String = ControlChars.Quote
+
+    Private Sub ThisAddIn_Startup(ByVal sender As Object, ByVal e As System.EventArgs)
+        Try
+            gTimeZone = TimeZoneInfo.Local.StandardName
+            gAppVersion = Assembly.GetExecutingAssembly().GetName().Version.ToString
+            gOutlookVersion = GetOutlookVersion(Application.Version)
+
+            gRalsarexSite = My.Settings.RalsaRex_Site & "/"
+            gWebRequestSite = My.Settings.WebRequest_Site
+            gFeedbackSite = My.Settings.Feedback_Site
+            gHelpSite = My.Settings.Help_Site
+            gRequestTimeout = My.Settings.Request_Timeout
+            gTrackON = My.Settings.Track_ON
+            gTrackLMOnly = My.Settings.Track_LMOnly
+            gCancelSend = My.Settings.Cancel_Send
+            gVerifyLink = My.Settings.Verify_Link
+            gInsertImage = My.Settings.Insert_Image
+            gUserScheme = My.Settings.User_Scheme
+            gUserHostName = My.Settings.User_HostName
+
+            gUserAppPath = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), "WebTracker2010") & IO.Path.DirectorySeparatorChar
+            gUserLinksFilename = "userlinks.xml"
+            gLogFilename = "webtracker.log"
+
+            gUserPattern = uGetPattern()
+            Load_User_Links()
+
+            AddHandler Application.ItemSend, AddressOf Application_ItemSend
+        Catch ex As Exception
+            handleError(ex, "ThisAddIn", "ThisAddIn_Startup", "")
+        End Try
+    End Sub
+
+    Private Sub ThisAddIn_Shutdown(ByVal sender As Object, ByVal e As System.EventArgs)
+        RemoveHandler Application.ItemSend, AddressOf Application_ItemSend
+    End Sub
 
     Private Sub Application_ItemSend(ByVal Item As Object, ByRef Cancel As Boolean)
         If TypeOf Item Is Outlook.MailItem Then
