@@ -648,6 +648,43 @@ Module modUtilities
             End If
         End If
     End Function
+    Public Sub InsertLink_Click(ByVal sender As Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs)
+        Try
+            ' Tags are "LM~~~~", "LNK~url~text~image~alt~type~" or "ALL~folder", as Menu1_Populate packs them.
+            Dim aTag() As String = Split(e.Control.Tag, "~")
+            Select Case aTag(0)
+                Case "LM"
+                    Open_Link_Manager()
+                Case "LNK"
+                    InsertLink(aTag(1), aTag(2), aTag(3), aTag(4), aTag(5))
+                Case "ALL"
+                    For Each opt As lstOptions In m_listmenu
+                        If opt.linkfolder = aTag(1) Then InsertLink(opt.weburl, opt.linktext, opt.imagefileName, opt.imagealttext, opt.linktype)
+                    Next
+            End Select
+        Catch ex As Exception
+            handleError(ex, "modUtilities", "InsertLink_Click", "")
+        End Try
+    End Sub
+    Private Sub InsertLink(ByVal url As String, ByVal text As String, ByVal image As String, ByVal alt As String, ByVal linktype As String)
+        Dim objMail As Outlook.MailItem = Globals.ThisAddIn.Application.ActiveInspector().CurrentItem
+        Dim sHtml As String = text
+        Select Case linktype
+            Case "Attachment"
+                objMail.Attachments.Add(url)
+                Return
+            Case "Image"
+                sHtml = "<img src=""" & image & """ alt=""" & alt & """>"
+        End Select
+        sHtml = "<a href=""" & url & """>" & sHtml & "</a>"
+        ' Goes in before the last "</body>", or at the end where there is none.
+        Dim iPos As Integer = InStrRev(objMail.HTMLBody, "</body>", , CompareMethod.Text)
+        If iPos > 0 Then
+            objMail.HTMLBody = objMail.HTMLBody.Insert(iPos - 1, sHtml)
+        Else
+            objMail.HTMLBody = objMail.HTMLBody & sHtml
+        End If
+    End Sub
 
 
 End Module
