@@ -37,13 +37,17 @@ Public Module Ui
                              Sub()
                                  For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
                                      If Not f.Visible OrElse Not seen.Add(f) Then Continue For
-                                     Try
-                                         If pending.Count = 0 Then Throw New Exception("Unexpected dialog: " & TextOf(f))
-                                         pending.Dequeue()(f)
-                                     Catch ex As Exception
-                                         If failure Is Nothing Then failure = ex
-                                         f.Close()
-                                     End Try
+                                     Dim handler As Action(Of Form) = If(pending.Count = 0, Nothing, pending.Dequeue())
+                                     ' Posted, so that the dialogs a handler opens reach the next handlers.
+                                     f.BeginInvoke(Sub()
+                                                       Try
+                                                           If handler Is Nothing Then Throw New Exception("Unexpected dialog: " & TextOf(f))
+                                                           handler(f)
+                                                       Catch ex As Exception
+                                                           If failure Is Nothing Then failure = ex
+                                                           f.Close()
+                                                       End Try
+                                                   End Sub)
                                  Next
                              End Sub
                          timer.Start()
