@@ -199,7 +199,7 @@ Partial Public Class ThisAddIn
                     ' Duplicates are found by a case-insensitive search of the "~"-delimited list,
                     ' and the first occurrence's text is kept. aryURL, arrayText, arrayResolve and
                     ' arrayReason are parallel and must grow together.
-                    If InStr(strAnchorList, sName & "~", CompareMethod.Text) <= 0 Then
+                    If InStr(strAnchorList, "~" & sName & "~", CompareMethod.Text) <= 0 Then
                         aryURL.Add(sName)
                         strAnchorList = strAnchorList & "~" & sName & "~"
                         Dim strClean2 As String = System.Text.RegularExpressions.Regex.Replace(sHref, "<.*?>", "")
