@@ -13,6 +13,7 @@ Public Module Host
     Public Property AddIn As WebTracker2010.ThisAddIn
 
     Private ReadOnly Factory As New Microsoft.Office.Tools.Outlook.Factory()
+    Private Const Usage As String = "commands: ribbons, click PATH, toggle PATH, new, to TEXT, subject TEXT, body HTML, send, print, quit"
 
     Private Class ServiceProvider
         Implements IServiceProvider
@@ -98,7 +99,7 @@ Public Module Host
                 Return String.Format("To: {0}{4}Subject: {1}{4}Attachments: {2}{4}Sent: {3}{4}{5}", mail.To, mail.Subject,
                     String.Join("; ", mail.Attachments.Cast(Of Attachment)().Select(Function(a) a.PathName)), mail.Sent, Environment.NewLine, mail.HTMLBody)
             Case Else
-                Return "commands: ribbons, click PATH, toggle PATH, new, to TEXT, subject TEXT, body HTML, send, print, quit"
+                Return Usage
         End Select
         Return "ok"
     End Function
@@ -106,7 +107,7 @@ Public Module Host
     <STAThread()>
     Public Sub Main()
         Load(ConfigurationManager.AppSettings("AccountAddress"))
-        Console.WriteLine(Execute("help"))
+        Console.WriteLine(Usage)
         Do
             Console.Write("> ")
             Dim line As String = Console.ReadLine()
