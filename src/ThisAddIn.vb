@@ -22,19 +22,12 @@ Partial Public Class ThisAddIn
             gFeedbackSite = My.Settings.Feedback_Site
             gHelpSite = My.Settings.Help_Site
             gRequestTimeout = My.Settings.Request_Timeout
-            gTrackON = My.Settings.Track_ON
-            gTrackLMOnly = My.Settings.Track_LMOnly
-            gCancelSend = My.Settings.Cancel_Send
-            gVerifyLink = My.Settings.Verify_Link
-            gInsertImage = My.Settings.Insert_Image
-            gUserScheme = My.Settings.User_Scheme
-            gUserHostName = My.Settings.User_HostName
+            Load_User_Preferences()
 
             gUserAppPath = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), "WebTracker2010") & IO.Path.DirectorySeparatorChar
             gUserLinksFilename = "userlinks.xml"
             gLogFilename = "webtracker.log"
 
-            gUserPattern = uGetPattern()
             Load_User_Links()
 
             AddHandler Application.ItemSend, AddressOf Application_ItemSend

@@ -23,14 +23,7 @@ Public Class frmSettings
         My.Settings.User_HostName = txtHostName.Text
         My.Settings.Save()
 
-        gTrackON = My.Settings.Track_ON
-        gTrackLMOnly = My.Settings.Track_LMOnly
-        gCancelSend = My.Settings.Cancel_Send
-        gVerifyLink = My.Settings.Verify_Link
-        gInsertImage = My.Settings.Insert_Image
-        gUserScheme = My.Settings.User_Scheme
-        gUserHostName = My.Settings.User_HostName
-        gUserPattern = uGetPattern()
+        Load_User_Preferences()
 
         ' Open messages and Outlook's picture option are touched only when their setting changed.
         If gTrackON <> bolTrackON Then Update_Inspectors(True)

@@ -648,6 +648,19 @@ Module modUtilities
             End If
         End If
     End Function
+    ''' <summary>
+    ''' Sets the user's preferences from My.Settings, and the link pattern that follows from them.
+    ''' </summary>
+    Public Sub Load_User_Preferences()
+        gTrackON = My.Settings.Track_ON
+        gTrackLMOnly = My.Settings.Track_LMOnly
+        gCancelSend = My.Settings.Cancel_Send
+        gVerifyLink = My.Settings.Verify_Link
+        gInsertImage = My.Settings.Insert_Image
+        gUserScheme = My.Settings.User_Scheme
+        gUserHostName = My.Settings.User_HostName
+        gUserPattern = uGetPattern()
+    End Sub
     Public Sub InsertLink_Click(ByVal sender As Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs)
         Try
             ' Tags are "LM~~~~", "LNK~url~text~image~alt~type~" or "ALL~folder", as Menu1_Populate packs them.

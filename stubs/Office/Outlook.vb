@@ -103,14 +103,11 @@ Namespace Global.Microsoft.Office.Interop.Outlook
         Public ReadOnly Property AccountType As OlAccountType
     End Class
 
-    Public Class Accounts
+    ''' <summary>What Outlook's collections share: a count and For Each.</summary>
+    Public MustInherit Class Items(Of T)
         Implements IEnumerable
 
-        Private ReadOnly _items As New List(Of Account)
-
-        Public Sub New(ByVal ParamArray accounts As Account())
-            _items.AddRange(accounts)
-        End Sub
+        Protected ReadOnly _items As New List(Of T)
 
         Public ReadOnly Property Count As Integer
             Get
@@ -121,6 +118,14 @@ Namespace Global.Microsoft.Office.Interop.Outlook
         Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
             Return _items.GetEnumerator()
         End Function
+    End Class
+
+    Public Class Accounts
+        Inherits Items(Of Account)
+
+        Public Sub New(ByVal ParamArray accounts As Account())
+            _items.AddRange(accounts)
+        End Sub
     End Class
 
     Public Class Recipient
@@ -140,9 +145,7 @@ Namespace Global.Microsoft.Office.Interop.Outlook
     ''' <summary>The recipients of a message, read from its To line: "Name &lt;address&gt;" or a bare
     ''' address, separated by ";" or ",".</summary>
     Public Class Recipients
-        Implements IEnumerable
-
-        Private ReadOnly _items As New List(Of Recipient)
+        Inherits Items(Of Recipient)
 
         Public Sub New(ByVal toLine As String)
             For Each part As String In If(toLine, "").Split(";"c, ","c)
@@ -158,16 +161,6 @@ Namespace Global.Microsoft.Office.Interop.Outlook
                 End If
             Next
         End Sub
-
-        Public ReadOnly Property Count As Integer
-            Get
-                Return _items.Count
-            End Get
-        End Property
-
-        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return _items.GetEnumerator()
-        End Function
     End Class
 
     Public Class PropertyAccessor
@@ -215,9 +208,7 @@ Namespace Global.Microsoft.Office.Interop.Outlook
     End Class
 
     Public Class Attachments
-        Implements IEnumerable
-
-        Private ReadOnly _items As New List(Of Attachment)
+        Inherits Items(Of Attachment)
 
         ''' <summary>Attaches the file at Source, which must exist.</summary>
         Public Function Add(ByVal Source As Object, Optional ByVal Type As Object = Nothing, Optional ByVal Position As Object = Nothing, Optional ByVal DisplayName As Object = Nothing) As Attachment
@@ -225,16 +216,6 @@ Namespace Global.Microsoft.Office.Interop.Outlook
             Dim item As New Attachment(CStr(Source))
             _items.Add(item)
             Return item
-        End Function
-
-        Public ReadOnly Property Count As Integer
-            Get
-                Return _items.Count
-            End Get
-        End Property
-
-        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return _items.GetEnumerator()
         End Function
     End Class
 
@@ -314,15 +295,9 @@ Namespace Global.Microsoft.Office.Interop.Outlook
 
     ''' <summary>The open Inspectors, 1-based as in Outlook.</summary>
     Public Class Inspectors
+        Inherits Items(Of Inspector)
+
         Public Event NewInspector As InspectorsEvents_NewInspectorEventHandler
-
-        Private ReadOnly _items As New List(Of Inspector)
-
-        Public ReadOnly Property Count As Integer
-            Get
-                Return _items.Count
-            End Get
-        End Property
 
         Default Public ReadOnly Property Item(ByVal Index As Object) As Inspector
             Get
