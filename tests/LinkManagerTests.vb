@@ -3,26 +3,12 @@ Imports System.IO
 Imports WebTracker2010
 
 Public Class LinkManagerTests
-    ' The form is driven from a posted call, so that the dialogs it opens reach the next handlers.
     Private Shared Sub Manage(ByVal drive As Action(Of frmLinks), ByVal ParamArray dialogs As Action(Of Form)())
         AddIn.UseLinks(AddIn.SampleLinks)
         gUserScheme = ""
         gUserHostName = ""
         gUserPattern = uGetPattern()
-        Dim failure As Exception = Nothing
-        Try
-            AddIn.Command("click Link Manager", {New Action(Of Form)(Sub(f) f.BeginInvoke(Sub()
-                                                                                             Try
-                                                                                                 drive(CType(f, frmLinks))
-                                                                                             Catch ex As Exception
-                                                                                                 failure = ex
-                                                                                                 bolLinkChanges = False
-                                                                                                 f.Close()
-                                                                                             End Try
-                                                                                         End Sub))}.Concat(dialogs).ToArray())
-        Finally
-            If failure IsNot Nothing Then Throw New Exception(failure.Message, failure)
-        End Try
+        AddIn.Command("click Link Manager", {New Action(Of Form)(Sub(f) drive(CType(f, frmLinks)))}.Concat(dialogs).ToArray())
     End Sub
 
     Private Shared Sub Pick(ByVal lm As frmLinks, ByVal folder As String, Optional ByVal link As String = Nothing)
