@@ -10,16 +10,11 @@ Namespace Global.Microsoft.Office.Interop.Outlook
     End Enum
 
     Public Enum OlBodyFormat
-        olFormatUnspecified = 0
-        olFormatPlain = 1
         olFormatHTML = 2
-        olFormatRichText = 3
     End Enum
 
     Public Enum OlImportance
-        olImportanceLow = 0
         olImportanceNormal = 1
-        olImportanceHigh = 2
     End Enum
 
     Public Enum OlAccountType
@@ -200,11 +195,9 @@ Namespace Global.Microsoft.Office.Interop.Outlook
     Public Class Attachment
         Public Sub New(ByVal path As String)
             PathName = path
-            FileName = IO.Path.GetFileName(path)
         End Sub
 
         Public ReadOnly Property PathName As String
-        Public ReadOnly Property FileName As String
     End Class
 
     Public Class Attachments

@@ -79,14 +79,10 @@ Namespace Global.Microsoft.Office.Tools.Ribbon
     Public MustInherit Class RibbonControl
         Inherits RibbonComponent
 
-        Public Property Enabled As Boolean = True
-        Public Property Visible As Boolean = True
         Public Property ScreenTip As String = ""
-        Public Property SuperTip As String = ""
         Public Property Image As Image
         Public Property OfficeImageId As String = ""
         Public Property ShowImage As Boolean
-        Public Property ShowLabel As Boolean = True
         Public Property ControlSize As RibbonControlSize = RibbonControlSize.RibbonControlSizeRegular
     End Class
 
@@ -122,9 +118,6 @@ Namespace Global.Microsoft.Office.Tools.Ribbon
 
     Public Class RibbonDropDownItem
         Inherits RibbonComponent
-
-        Public Property Image As Image
-        Public Property ScreenTip As String = ""
     End Class
 
     Public Class RibbonControlId

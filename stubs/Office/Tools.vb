@@ -13,10 +13,7 @@ Namespace Global.Microsoft.VisualStudio.Tools.Applications.Runtime
         Inherits Attribute
 
         Public Sub New(ByVal index As Integer)
-            Me.Index = index
         End Sub
-
-        Public ReadOnly Property Index As Integer
     End Class
 
     ''' <summary>The data cache of a document; an Outlook add-in has none.</summary>
