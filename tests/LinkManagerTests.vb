@@ -145,17 +145,17 @@ Public Class LinkManagerTests
                    Ui.Press(lm, "New Link")
                    Ui.Press(lm, "New Folder")
                    Ui.Press(lm, "Close")
-               End Sub, Sub(f) f.BeginInvoke(Sub()
-                                                 Ui.Press(f, "Save+Close")
-                                                 LinkForm("Dup", "http://www.skip.example.com")(f)
-                                                 Ui.Press(f, "Cancel")
-                                             End Sub),
+               End Sub, Sub(f)
+                            Ui.Press(f, "Save+Close")
+                            LinkForm("Dup", "http://www.skip.example.com")(f)
+                            Ui.Press(f, "Cancel")
+                        End Sub,
                Ui.Answer("Insert Link Name must be entered", "OK"), Ui.Answer("Link already exists in Ignore Links folder", "OK"),
-               Sub(f) f.BeginInvoke(Sub()
-                                        FolderForm("Ignore Links")(f)
-                                        FolderForm("Work")(f)
-                                        Ui.Press(f, "Cancel")
-                                    End Sub),
+               Sub(f)
+                   FolderForm("Ignore Links")(f)
+                   FolderForm("Work")(f)
+                   Ui.Press(f, "Cancel")
+               End Sub,
                Ui.Answer("Name is reserved.", "OK"), Ui.Answer("Folder already exists.", "OK"))
     End Sub
 
