@@ -1,4 +1,4 @@
-﻿Imports System.Xml
+Imports System.Xml
 Imports System.Text.RegularExpressions
 Imports System.Text
 Imports Outlook = Microsoft.Office.Interop.Outlook
