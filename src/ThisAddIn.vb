@@ -44,8 +44,10 @@ Partial Public Class ThisAddIn
         If TypeOf Item Is Outlook.MailItem Then
             Dim objMail As Outlook.MailItem = Item
             Dim objInspector As Outlook.Inspector = objMail.GetInspector()
-            ' Tracking runs only when the ribbon toggle for this message's inspector is checked.
-            If Globals.Ribbons(objInspector).myRibbon.ToggleButton1.Checked = False Then
+            ' Tracking runs only when the ribbon toggle for this message's inspector is checked. A
+            ' message whose window never opened (an inline reply) has no ribbon, so it is not tracked.
+            Dim objRibbon As myRibbon = Globals.Ribbons(objInspector).myRibbon
+            If objRibbon Is Nothing OrElse objRibbon.ToggleButton1.Checked = False Then
                 Exit Sub
             End If
 

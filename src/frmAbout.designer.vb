@@ -99,7 +99,7 @@ Partial Class frmAbout
         '
         'btnOK
         '
-        Me.btnOK.Location = New System.Drawing.Point(330, 272)
+        Me.btnOK.Location = New System.Drawing.Point(330, 204)
         Me.btnOK.Name = "btnOK"
         Me.btnOK.Size = New System.Drawing.Size(101, 23)
         Me.btnOK.TabIndex = 5

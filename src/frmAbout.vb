@@ -25,13 +25,14 @@ Public NotInheritable Class frmAbout
 
     Private Sub Panel1_Paint(ByVal sender As System.Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Panel1.Paint
 
-        Dim rect As Rectangle = New Rectangle(0, 0, Width, Height)
+        Dim rect As Rectangle = New Rectangle(0, 0, Panel1.Width, Panel1.Height)
 
 
         ' Draws a gradient from dark grey at top left to light grey at bottom right behind the
         ' transparent white product name label.
         Dim fadeBrush As Brush = New System.Drawing.Drawing2D.LinearGradientBrush(rect, Color.FromArgb(50, 50, 50), Color.FromArgb(220, 220, 220), Drawing2D.LinearGradientMode.ForwardDiagonal)
         e.Graphics.FillRectangle(fadeBrush, rect)
+        fadeBrush.Dispose()
 
 
         End Sub

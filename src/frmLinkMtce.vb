@@ -104,7 +104,7 @@ Public Class frmLinkMtce
                 For Each item In myTable.Rows
                     Dim lvalue As String = item("LinkFolder").ToString   'the group - labels
                     Dim DTrow_check As Integer = item("DTRow").ToString
-                    If lvalue = m_CurrentFolder Then
+                    If lvalue = m_CurrentFolder Or (lvalue = "" And m_CurrentFolder = "Insert Links") Then
                         MsgBox("Link already exists in this Folder", MsgBoxStyle.OkOnly, "Ralsarex")
                         cboLink.Focus()
                         Return False
@@ -178,7 +178,7 @@ skip_check:
                     ' gives the new row DTRow 12.
                     m_datatable.Rows.Add(cbStatus, ImageList1.Images.Item(img_index) _
                      , txtInsertName.Text, txtLinkText.Text, cboLink.Text _
-                     , Format(Now, "yyyy-MM-dd hh:mm:ss"), ImageList1.Images.Item(2) _
+                     , Format(Now, "yyyy-MM-dd HH:mm:ss"), ImageList1.Images.Item(2) _
                      , cboType.Text, m_linkseq, 0, FolderSav _
                      , txtImage.Text, txtAltImage.Text, 0, m_DTRow, "A")
                     m_DTRow = m_DTRow + 1
@@ -364,6 +364,7 @@ skip_check:
                     System.Drawing.Color.FromArgb(50, 50, 50), System.Drawing.Color.FromArgb(220, 220, 220), _
                     System.Drawing.Drawing2D.LinearGradientMode.ForwardDiagonal)
         e.Graphics.FillRectangle(backBrush, rect)
+        backBrush.Dispose()
     End Sub
  
     Private Function Valid_Link(ByVal slink As String) As Boolean

@@ -50,7 +50,7 @@ EH:
         Try
             'Gather up details of the error to display to the user when 
             'the handleError function is called.
-            LocalDebugDetail = "Date and Time: " & vbTab & vbTab & Now().ToString("yyyy-MM-dd hh:mm:ss") & " (" & gTimeZone & ")" & vbNewLine
+            LocalDebugDetail = "Date and Time: " & vbTab & vbTab & Now().ToString("yyyy-MM-dd HH:mm:ss") & " (" & gTimeZone & ")" & vbNewLine
             LocalDebugDetail += "Machine Name: " & vbTab & vbTab & Environment.MachineName & vbNewLine
             LocalDebugDetail += "Computer Info: " & vbTab & vbTab & My.Computer.Info.OSFullName & vbNewLine
             LocalDebugDetail += "Operating System: " & vbTab & Environment.OSVersion.ToString & vbNewLine
@@ -61,9 +61,7 @@ EH:
             LocalDebugDetail += "Outlook Version: " & vbTab & Globals.ThisAddIn.Application.Version & vbNewLine
             LocalDebugDetail += "Processor: " & vbTab & vbTab & Environment.GetEnvironmentVariable("PROCESSOR_ARCHITECTURE") & vbNewLine & vbNewLine
 
-            ' A Nothing Source makes this line throw, so the detail stops after the machine and
-            ' application sections.
-            LocalDebugDetail += "Exception Source: " & vbTab & e.Source.ToString & vbNewLine
+            LocalDebugDetail += "Exception Source: " & vbTab & e.Source & vbNewLine
             LocalDebugDetail += "Exception Type: " & vbTab & e.GetType.ToString & vbNewLine
             LocalDebugDetail += "Exception Error: " & vbTab & e.Message & vbNewLine & vbNewLine
 
@@ -96,7 +94,7 @@ EH:
         Try
             tempDebugStr = "<p class=MsoNormal><br>"
             tempDebugStr += "<table border='1' cellpadding='2' style='font-family:calibri; font-size:14px; background-color:#EFF0F1;'>"
-            tempDebugStr += "<tr><td style='color:#948A54;font-weight:bold;'>Date and Time</td><td>" & Now().ToString("yyyy-MM-dd hh:mm:ss") & "  (" & uEncodeXML(gTimeZone) & ")</td></tr>"
+            tempDebugStr += "<tr><td style='color:#948A54;font-weight:bold;'>Date and Time</td><td>" & Now().ToString("yyyy-MM-dd HH:mm:ss") & "  (" & uEncodeXML(gTimeZone) & ")</td></tr>"
             tempDebugStr += "<tr><td style='color:#948A54;font-weight:bold;'>Computer Info</td><td>" & uEncodeXML(My.Computer.Info.OSFullName) & "</td></tr>"
             tempDebugStr += "<tr><td style='color:#948A54;font-weight:bold;'>Operating System</td><td>" & uEncodeXML(Environment.OSVersion.ToString) & "</td></tr>"
             tempDebugStr += "<tr><td style='color:#948A54;font-weight:bold;'>Application Version</td><td>" & uEncodeXML(My.Application.Info.ProductName) & "  " & uEncodeXML(My.Application.Info.Version.ToString) & "</td></tr>"

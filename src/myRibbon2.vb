@@ -11,6 +11,7 @@ Public Class myRibbon2
     Private Sub btnAbout_Click1(sender As Object, e As RibbonControlEventArgs) Handles btnAbout.Click
         Dim frmA As New frmAbout
         frmA.ShowDialog()
+        frmA.Dispose()
     End Sub
 
     Private Sub btnFeedback_Click(sender As Object, e As RibbonControlEventArgs) Handles btnFeedback.Click
@@ -68,5 +69,6 @@ Public Class myRibbon2
     Private Sub btnSettings_Click(sender As Object, e As RibbonControlEventArgs) Handles btnSettings.Click
         Dim frmSet As New frmSettings
         frmSet.ShowDialog()
+        frmSet.Dispose()
     End Sub
 End Class

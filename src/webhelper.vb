@@ -57,7 +57,7 @@ Public Class JSONHelper
             End If
             Return obj
         Catch ex As Exception
-            Call handleError(ex, "JSONHelper", "Deserialize", pjson.ToString)
+            Call handleError(ex, "JSONHelper", "Deserialize", pjson)
             ' For a value type T this returns the default value, not a null.
             Return Nothing
         End Try

@@ -73,6 +73,8 @@ Public Class LinkManagerTests
                    Pick(lm, "Work")
                    Ui.Press(lm, "New Link")
                    Assert.Equal({"Docs", "Wiki", "News"}, Names(lm))
+                   Dim updated As Date = Date.ParseExact(m_datatable.Rows(m_datatable.Rows.Count - 1)("Updated"), "yyyy-MM-dd HH:mm:ss", Nothing)
+                   Assert.InRange(Now - updated, TimeSpan.Zero, TimeSpan.FromMinutes(1))
                    Ui.Press(lm, "Save")
                    Ui.Press(lm, "Close")
                End Sub, FolderForm("Team"), LinkForm("Plan", "http://www.example.com/plan"), LinkForm("News", "http://www.example.com/news"))
@@ -144,6 +146,8 @@ Public Class LinkManagerTests
                    Pick(lm, "Work")
                    Ui.Press(lm, "New Link")
                    Ui.Press(lm, "New Folder")
+                   Pick(lm, "Insert Links")
+                   Ui.Press(lm, "New Link")
                    Ui.Press(lm, "Close")
                End Sub, Sub(f)
                             Ui.Press(f, "Save+Close")
@@ -156,7 +160,11 @@ Public Class LinkManagerTests
                    FolderForm("Work")(f)
                    Ui.Press(f, "Cancel")
                End Sub,
-               Ui.Answer("Name is reserved.", "OK"), Ui.Answer("Folder already exists.", "OK"))
+               Ui.Answer("Name is reserved.", "OK"), Ui.Answer("Folder already exists.", "OK"),
+               Sub(f)
+                   LinkForm("Again", "http://www.example.com/home")(f)
+                   Ui.Press(f, "Cancel")
+               End Sub, Ui.Answer("Link already exists in this Folder", "OK"))
     End Sub
 
     <Fact>

@@ -97,6 +97,17 @@ Public Class SendTests
     End Sub
 
     <Fact>
+    Public Sub AMessageWhoseWindowNeverOpenedGoesOutUnchanged()
+        gTrackON = True
+        Dim mail As MailItem = CType(Host.Outlook.CreateItem(OlItemType.olMailItem), MailItem)
+        mail.To = "ann@example.com"
+        mail.HTMLBody = Html(Home)
+        Ui.Run(Sub() mail.Send())
+        Assert.True(mail.Sent)
+        Assert.Equal(Html(Home), mail.HTMLBody)
+    End Sub
+
+    <Fact>
     Public Sub NoRecipientStopsTheSendWhenTheUserPrefersToCancel()
         gCancelSend = True
         NewMail(True, "", Home)

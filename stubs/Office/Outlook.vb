@@ -253,18 +253,15 @@ Namespace Global.Microsoft.Office.Interop.Outlook
             End Get
         End Property
 
-        ''' <summary>The message's Inspector, opened (and announced to NewInspector) on first
-        ''' use.</summary>
+        ''' <summary>The message's Inspector; its window opens (and is announced to NewInspector)
+        ''' only on Display.</summary>
         Public Function GetInspector() As Inspector
-            If _inspector Is Nothing Then
-                _inspector = New Inspector(Me)
-                _app.Inspectors.Open(_inspector)
-            End If
+            If _inspector Is Nothing Then _inspector = New Inspector(Me)
             Return _inspector
         End Function
 
         Public Sub Display(Optional ByVal Modal As Object = Nothing)
-            GetInspector()
+            If Not _app.Inspectors.Cast(Of Inspector)().Contains(GetInspector()) Then _app.Inspectors.Open(_inspector)
         End Sub
 
         ''' <summary>Raises ItemSend; unless a handler cancels, the message goes out and its window
