@@ -62,10 +62,10 @@ Public Class LinkManagerTests
 
     <Fact>
     Public Sub AddingLinksAndSavingRewritesTheFileAndTheOpenMessagesMenu()
-        Dim folder As String = Path.GetDirectoryName(AddIn.LinksFile)
-        Dim kept As Integer = Directory.GetFiles(folder, "userlinks *.xml").Length
         gTrackON = False
         AddIn.Command("new")
+        Dim folder As String = Path.GetDirectoryName(AddIn.LinksFile)
+        Dim kept As Integer = Directory.GetFiles(folder, "userlinks *.xml").Length
         Manage(Sub(lm)
                    Ui.Press(lm, "New Folder")
                    Pick(lm, "Team")
