@@ -261,7 +261,7 @@ Namespace Global.Microsoft.Office.Interop.Outlook
         End Function
 
         Public Sub Display(Optional ByVal Modal As Object = Nothing)
-            If Not _app.Inspectors.Cast(Of Inspector)().Contains(GetInspector()) Then _app.Inspectors.Open(_inspector)
+            _app.Inspectors.Open(GetInspector())
         End Sub
 
         ''' <summary>Raises ItemSend; unless a handler cancels, the message goes out and its window
@@ -295,7 +295,9 @@ Namespace Global.Microsoft.Office.Interop.Outlook
             End Get
         End Property
 
+        ''' <summary>Opens the Inspector's window, unless it is open already.</summary>
         Friend Sub Open(ByVal inspector As Inspector)
+            If _items.Contains(inspector) Then Return
             _items.Add(inspector)
             RaiseEvent NewInspector(inspector)
         End Sub
