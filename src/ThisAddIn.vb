@@ -89,7 +89,7 @@ Partial Public Class ThisAddIn
         arrayReason.Clear()
         aryFinalURL.Clear()
         Dim newBodyPost As String
-        Dim gMailBodyPre As String
+        Dim strMailBodyPre As String
         Dim strRecipient As String
         Dim UniqueID As Boolean
         Dim strPostString As String
@@ -147,7 +147,7 @@ Partial Public Class ThisAddIn
             End If
 
             ' Everything before "<body" is kept as it is and rejoined at the end.
-            gMailBodyPre = objMail.HTMLBody.Substring(0, iEndTag - 1)
+            strMailBodyPre = objMail.HTMLBody.Substring(0, iEndTag - 1)
 
             ' A zero iStart (no marker) or a marker before the body tag means the whole body from
             ' "<body" on is processed.
@@ -197,9 +197,9 @@ Partial Public Class ThisAddIn
                     If InStr(strAnchorList, "~" & sName & "~", CompareMethod.Text) <= 0 Then
                         aryURL.Add(sName)
                         strAnchorList = strAnchorList & "~" & sName & "~"
-                        Dim strClean2 As String = System.Text.RegularExpressions.Regex.Replace(sHref, "<.*?>", "")
-                        strClean2 = strClean2.Replace("&lt;", "<").Replace("&gt;", ">")
-                        arrayText.Add(strClean2)
+                        Dim strClean As String = System.Text.RegularExpressions.Regex.Replace(sHref, "<.*?>", "")
+                        strClean = strClean.Replace("&lt;", "<").Replace("&gt;", ">")
+                        arrayText.Add(strClean)
                         arrayResolve.Add("N")
                         arrayReason.Add("")
                     End If
@@ -270,7 +270,7 @@ Partial Public Class ThisAddIn
             If strLinkList = "" And gInsertImage = False Then
                 lstHref = Nothing
                 objMail = Nothing
-                gMailBodyPre = Nothing
+                strMailBodyPre = Nothing
                 newBodyPost = Nothing
                 strFromField = Nothing
                 Return 0
@@ -283,7 +283,7 @@ Partial Public Class ThisAddIn
                     If mRtn = vbNo Then
                         lstHref = Nothing
                         objMail = Nothing
-                        gMailBodyPre = Nothing
+                        strMailBodyPre = Nothing
                         newBodyPost = Nothing
                         strFromField = Nothing
                         Return 2
@@ -296,7 +296,7 @@ Partial Public Class ThisAddIn
             lstHref = Nothing
             If requestJSON Is Nothing Then
                 objMail = Nothing
-                gMailBodyPre = Nothing
+                strMailBodyPre = Nothing
                 newBodyPost = Nothing
                 strFromField = Nothing
                 Return 1
@@ -309,7 +309,7 @@ Partial Public Class ThisAddIn
             ' response counts as a failure.
             If mResponse = Nothing Then
                 objMail = Nothing
-                gMailBodyPre = Nothing
+                strMailBodyPre = Nothing
                 newBodyPost = Nothing
                 strFromField = Nothing
                 Return 1
@@ -321,7 +321,7 @@ Partial Public Class ThisAddIn
 
             If mWebResponse Is Nothing Then
                 objMail = Nothing
-                gMailBodyPre = Nothing
+                strMailBodyPre = Nothing
                 newBodyPost = Nothing
                 strFromField = Nothing
                 Return 1
@@ -361,7 +361,7 @@ Partial Public Class ThisAddIn
             If msgOpt <> 0 Then
                 objMail = Nothing
                 mWebResponse = Nothing
-                gMailBodyPre = Nothing
+                strMailBodyPre = Nothing
                 newBodyPost = Nothing
                 strFromField = Nothing
                 Return msgOpt
@@ -379,9 +379,9 @@ Partial Public Class ThisAddIn
             Dim UriString As String
 
             Dim foundIndx As Integer
-            Dim foundIndxEndTag As Integer
-            Dim foundIndxStartTag As Integer
-            Dim foundIndxBeginTag As Integer
+            Dim foundIndxHref As Integer
+            Dim foundIndxCloseTag As Integer
+            Dim foundIndxOpenTag As Integer
 
             If mWebResponse.hrefID Is Nothing Then
             Else
@@ -407,19 +407,19 @@ Partial Public Class ThisAddIn
                     While foundIndx <> -1
                         Dim BeforeChar1 As String = newBodyPost.Substring(foundIndx - 1, 1)
                         Dim AfterChar1 As String = newBodyPost.Substring(foundIndx + Len(strURL), 1)
-                        foundIndxStartTag = InStr(foundIndx + strURL.Length, newBodyPost, "</a>", CompareMethod.Text)
-                        foundIndxBeginTag = InStr(foundIndx + strURL.Length, newBodyPost, "<a ", CompareMethod.Text)
+                        foundIndxCloseTag = InStr(foundIndx + strURL.Length, newBodyPost, "</a>", CompareMethod.Text)
+                        foundIndxOpenTag = InStr(foundIndx + strURL.Length, newBodyPost, "<a ", CompareMethod.Text)
                         ' InStr results are 1-based while foundIndx is 0-based. The checks below
                         ' treat an occurrence followed by "</a>" before the next "<a " as text
                         ' inside an existing anchor, which is left as it is.
-                        foundIndxEndTag = InStr(foundIndx - 7, newBodyPost, " href=", CompareMethod.Text)
-                        If foundIndxEndTag < foundIndx And foundIndxEndTag > 0 Then
+                        foundIndxHref = InStr(foundIndx - 7, newBodyPost, " href=", CompareMethod.Text)
+                        If foundIndxHref < foundIndx And foundIndxHref > 0 Then
                             UniqueID = True
-                        ElseIf foundIndxStartTag > foundIndxBeginTag And foundIndxBeginTag > 0 Then
+                        ElseIf foundIndxCloseTag > foundIndxOpenTag And foundIndxOpenTag > 0 Then
                             UniqueID = True
-                        ElseIf foundIndxStartTag = 0 And foundIndxBeginTag = 0 Then
+                        ElseIf foundIndxCloseTag = 0 And foundIndxOpenTag = 0 Then
                             UniqueID = True
-                        ElseIf foundIndxStartTag < foundIndxBeginTag And foundIndxStartTag = 0 Then
+                        ElseIf foundIndxCloseTag < foundIndxOpenTag And foundIndxCloseTag = 0 Then
                             UniqueID = True
                         Else
                             UniqueID = False
@@ -477,14 +477,14 @@ Partial Public Class ThisAddIn
                 End If
 
                 dbg("Combine")
-                objMail.HTMLBody = gMailBodyPre & newBodyPost
+                objMail.HTMLBody = strMailBodyPre & newBodyPost
             Else
-                objMail.HTMLBody = gMailBodyPre & newBodyPost
+                objMail.HTMLBody = strMailBodyPre & newBodyPost
             End If
 
             dbg("End Log")
             objMail = Nothing
-            gMailBodyPre = Nothing
+            strMailBodyPre = Nothing
             newBodyPost = Nothing
             mWebResponse = Nothing
             Return 0

@@ -29,7 +29,7 @@ Public Class frmFolderMtce
         Me.Close()
     End Sub
 
-    Private Sub frmGroup_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmFolderMtce_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         ' Any mode other than NEW or EDIT leaves the designer title and an empty name.
         Select Case m_CurrentMode

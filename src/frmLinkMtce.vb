@@ -36,7 +36,7 @@ Public Class frmLinkMtce
         m_CurrentAltImg = palt
         m_CurrentName = pname
 
-        ' The fields must be set before ShowDialog because frmEdit_Load reads them. The call
+        ' The fields must be set before ShowDialog because frmLinkMtce_Load reads them. The call
         ' returns only once the dialog closes.
         Me.ShowDialog()
 
@@ -228,7 +228,7 @@ skip_check:
         myTable = Nothing
         mview = Nothing
     End Sub
-    Private Sub frmEdit_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmLinkMtce_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         labFolder.Text = m_CurrentFolder
         cboLink_Populate()
@@ -271,7 +271,7 @@ skip_check:
     Private Sub txtLink_Enter(ByVal sender As Object, ByVal e As System.EventArgs)
         sender.SelectAll()
     End Sub
-    Private Sub txtName_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtLinkText.Enter
+    Private Sub txtLinkText_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtLinkText.Enter
         sender.SelectAll()
     End Sub
     Private Sub btnAddress_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAddress.Click

@@ -8,7 +8,7 @@ Public Class myRibbon2
         Open_Link_Manager()
     End Sub
 
-    Private Sub btnAbout_Click1(sender As Object, e As RibbonControlEventArgs) Handles btnAbout.Click
+    Private Sub btnAbout_Click(sender As Object, e As RibbonControlEventArgs) Handles btnAbout.Click
         Dim frmA As New frmAbout
         frmA.ShowDialog()
         frmA.Dispose()
