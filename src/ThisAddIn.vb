@@ -110,7 +110,6 @@ Partial Public Class ThisAddIn
         Dim msgOpt As Integer
         Try
 
-            strRecipient = ""
             strRecipient = GetSMTPAddress(objMail)
             If strRecipient = "" Then
                 MsgBox("Recipient missing" & vbCrLf & "Links not resolved.", MsgBoxStyle.OkOnly, "Ralsarex")
@@ -128,7 +127,6 @@ Partial Public Class ThisAddIn
                 Return 1
             End If
 
-            strSubject = ""
             strSubject = objMail.Subject
 
 
@@ -316,7 +314,6 @@ Partial Public Class ThisAddIn
             End If
 
             dbg("Evaluate Response")
-            mWebResponse = New WebResponse_ID
             mWebResponse = JSONHelper.Deserialize(Of WebResponse_ID)(mResponse)
 
             If mWebResponse Is Nothing Then
@@ -349,9 +346,9 @@ Partial Public Class ThisAddIn
                     frmMsg.rtbMessage.Text = mWebResponse.verbiage
                     ' OK or Cancel from the dialog maps to 1 and any other result maps to 2.
                     msgOpt = frmMsg.ShowDialog()
-                    If msgOpt = 1 Then
+                    If msgOpt = DialogResult.OK Then
                         msgOpt = 1
-                    ElseIf msgOpt = 2 Then
+                    ElseIf msgOpt = DialogResult.Cancel Then
                         msgOpt = 1
                     Else
                         msgOpt = 2

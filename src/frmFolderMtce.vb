@@ -125,7 +125,6 @@ Public Class frmFolderMtce
                 Case "NEW"
                     'Add the node to the treeview on the left
 
-                    newnode = New TreeNode
                     newnode = m_parentnode.Nodes.Add(txtName.Text)
                     newnode.ImageIndex = 2
                     newnode.SelectedImageIndex = 2

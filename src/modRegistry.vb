@@ -8,8 +8,6 @@ Module modRegistry
     ''' inverse of gInsertImage: False writes 1, True writes 0.
     ''' </summary>
     Sub uSetRegValues()
-        Dim tblInsertImage As Boolean = True
-
         Try
             'This routine simply changes the Registry setting which tells
             'the system if images should be inserted in the messages or
@@ -30,8 +28,7 @@ Module modRegistry
                         RegkeyMR.SetValue("Send Pictures With Document", 1)
                         RegkeyMR.Close()
                         MsgBox("Change will not take effect until Outlook is restarted", , "Ralsarex")
-                    ' tblInsertImage is always True, so this case matches gInsertImage = True.
-                    Case tblInsertImage
+                    Case True
                         RegkeyMR.SetValue("Send Pictures With Document", 0)
                         RegkeyMR.Close()
                         MsgBox("Change will not take effect until Outlook is restarted", , "Ralsarex")
