@@ -102,8 +102,8 @@ Partial Public Class ThisAddIn
         Dim strStartHTML As String
         Dim strLinkList As String
         Dim myMatch As Match
-        Dim sHref As String
-        Dim sName As String
+        Dim sLinkText As String
+        Dim sLinkURL As String
         Dim strFromField As String
         Dim msgResult As Integer
         Dim frmMsg As dlgMessage
@@ -175,27 +175,27 @@ Partial Public Class ThisAddIn
             dbg("Matches: " & matches.Count)
 
             For Each myMatch In matches
-                sHref = ""
-                sName = Trim(myMatch.Groups("url").Value)
+                sLinkText = ""
+                sLinkURL = Trim(myMatch.Groups("url").Value)
                 ' An empty url group means gUserPattern matched a bare URL, so the whole match is
                 ' both the URL and its text.
-                If sName = "" Then
+                If sLinkURL = "" Then
                     'The ELSE portion is effective when a URL has been hyperlinked using a sender's default Mail Client
-                    sName = Trim(myMatch.Value)
-                    sHref = sName
+                    sLinkURL = Trim(myMatch.Value)
+                    sLinkText = sLinkURL
                 Else
-                    sHref = Trim(myMatch.Groups("text").Value)
+                    sLinkText = Trim(myMatch.Groups("text").Value)
                 End If
 
                 ' Links that already point at the tracking site are not sent again.
-                If InStr(1, sName, gRalsarexSite, CompareMethod.Text) <= 0 Then
+                If InStr(1, sLinkURL, gRalsarexSite, CompareMethod.Text) <= 0 Then
                     ' Duplicates are found by a case-insensitive search of the "~"-delimited list,
                     ' and the first occurrence's text is kept. aryURL, arrayText, arrayResolve and
                     ' arrayReason are parallel and must grow together.
-                    If InStr(strAnchorList, "~" & sName & "~", CompareMethod.Text) <= 0 Then
-                        aryURL.Add(sName)
-                        strAnchorList = strAnchorList & "~" & sName & "~"
-                        Dim strClean As String = System.Text.RegularExpressions.Regex.Replace(sHref, "<.*?>", "")
+                    If InStr(strAnchorList, "~" & sLinkURL & "~", CompareMethod.Text) <= 0 Then
+                        aryURL.Add(sLinkURL)
+                        strAnchorList = strAnchorList & "~" & sLinkURL & "~"
+                        Dim strClean As String = System.Text.RegularExpressions.Regex.Replace(sLinkText, "<.*?>", "")
                         strClean = strClean.Replace("&lt;", "<").Replace("&gt;", ">")
                         arrayText.Add(strClean)
                         arrayResolve.Add("N")

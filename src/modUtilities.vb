@@ -557,14 +557,14 @@ Module modUtilities
         Return button
     End Function
     Private Function CreateRibbonDropDownItem() As Microsoft.Office.Tools.Ribbon.RibbonDropDownItem
-        Dim button As Microsoft.Office.Tools.Ribbon.RibbonDropDownItem
-        button = Globals.Factory.GetRibbonFactory().CreateRibbonDropDownItem
-        Return button
+        Dim item As Microsoft.Office.Tools.Ribbon.RibbonDropDownItem
+        item = Globals.Factory.GetRibbonFactory().CreateRibbonDropDownItem
+        Return item
     End Function
     Private Function CreateRibbonMenu() As Microsoft.Office.Tools.Ribbon.RibbonMenu
-        Dim button As Microsoft.Office.Tools.Ribbon.RibbonMenu
-        button = Globals.Factory.GetRibbonFactory().CreateRibbonMenu
-        Return button
+        Dim menu As Microsoft.Office.Tools.Ribbon.RibbonMenu
+        menu = Globals.Factory.GetRibbonFactory().CreateRibbonMenu
+        Return menu
     End Function
     Public Sub Update_Inspectors(ByVal track_btn As Boolean)
         If Globals.ThisAddIn.Application.Inspectors.Count = 0 Then Exit Sub
