@@ -102,9 +102,9 @@ Public Class frmLinkMtce
                 ' many of its columns repeat.
                 myTable = mview.ToTable(True, "LinkFolder", "DTRow")
                 For Each item In myTable.Rows
-                    Dim lvalue As String = item("LinkFolder").ToString   'the group - labels
+                    Dim sFolder As String = item("LinkFolder").ToString   'the group - labels
                     Dim DTrow_check As Integer = item("DTRow").ToString
-                    If lvalue = m_CurrentFolder Or (lvalue = "" And m_CurrentFolder = "Insert Links") Then
+                    If sFolder = m_CurrentFolder Or (sFolder = "" And m_CurrentFolder = "Insert Links") Then
                         MsgBox("Link already exists in this Folder", MsgBoxStyle.OkOnly, "Ralsarex")
                         cboLink.Focus()
                         Return False
@@ -112,7 +112,7 @@ Public Class frmLinkMtce
                     ' Web Links rows never block a save. An Ignore Links row blocks unless it is
                     ' the row being edited. A row in any other folder blocks only when saving into
                     ' Ignore Links.
-                    Select Case lvalue 'other group labels
+                    Select Case sFolder 'other group labels
                         Case "Web Links"
                             'never a dup
                         Case "Ignore Links"
